@@ -404,6 +404,61 @@ Public Class Form1
 
 
     ' =============================================================================================
+    '   SETTINGS: one Name=Value a line, in a text file beside the exe
+    ' =============================================================================================
+    Private Function IniFileName() As String
+        Return PlatformAdjustedFileName(Application.StartupPath & "\CalvaRix.ini", "")
+    End Function
+
+    Private Sub Save_INI()
+        Dim s As String = ""
+        s += "Form1_Left=" & Me.Left & vbCrLf
+        s += "Form1_Top=" & Me.Top & vbCrLf
+        s += "Form2_Left=" & Form2.Left & vbCrLf
+        s += "Form2_Top=" & Form2.Top & vbCrLf
+        s += "Form2_Width=" & Form2.Width & vbCrLf
+        s += "Form2_Height=" & Form2.Height & vbCrLf
+        s += "FirstInputSlot=" & txt_FirstInputSlot.NumericValueInteger & vbCrLf
+        s += "NumInputSlots=" & txt_NumInputSlots.NumericValueInteger & vbCrLf
+        s += "PollingTime=" & txt_PollingTime.NumericValueInteger & vbCrLf
+        s += "ChangeSpeed=" & txt_ChangeSpeed.NumericValueInteger & vbCrLf
+        s += "PSN_File=" & PSN_File & vbCrLf
+        IO.File.WriteAllText(IniFileName(), s)
+    End Sub
+
+    ''' <summary>
+    ''' With no file, or a line that cannot be read, the designer's values stay.
+    ''' </summary>
+    Private Sub Load_INI()
+        If Not FileExists(IniFileName()) Then Exit Sub
+        For Each line As String In IO.File.ReadAllLines(IniFileName())
+            Dim p As Integer = line.IndexOf("="c)
+            If p < 1 Then Continue For
+            Dim value As String = line.Substring(p + 1)
+            Dim n As Integer
+            If line.StartsWith("PSN_File=") Then
+                PSN_File = value
+            ElseIf Integer.TryParse(value, n) Then
+                Select Case line.Substring(0, p)
+                    Case "Form1_Left" : Me.Left = n
+                    Case "Form1_Top" : Me.Top = n
+                    Case "Form2_Left" : Form2.Left = n
+                    Case "Form2_Top" : Form2.Top = n
+                    Case "Form2_Width" : Form2.Width = n
+                    Case "Form2_Height" : Form2.Height = n
+                    Case "FirstInputSlot" : txt_FirstInputSlot.NumericValueInteger = n
+                    Case "NumInputSlots" : txt_NumInputSlots.NumericValueInteger = n
+                    Case "PollingTime" : txt_PollingTime.NumericValueInteger = n
+                    Case "ChangeSpeed" : txt_ChangeSpeed.NumericValueInteger = n
+                End Select
+            End If
+        Next
+        LimitFormPosition(Me)
+        LimitFormPosition(Form2)
+    End Sub
+
+
+    ' =============================================================================================
     '   ToolTips
     ' =============================================================================================
     Dim ttp1 As ToolTip
