@@ -1,6 +1,18 @@
 Imports System.Runtime.ExceptionServices
 
 <Assembly: Xunit.v3.Parallelization(Mode:=Xunit.Sdk.ParallelMode.None)>
+<Assembly: AssemblyFixture(GetType(UiEnd))>
+
+''' <summary>
+''' After the last test, ends the UI thread: Mono 6.8 can hang when its shutdown aborts that
+''' thread inside the forms' message code.
+''' </summary>
+Public Class UiEnd
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EndUi()
+    End Sub
+End Class
 
 ''' <summary>
 ''' Runs the tests' form code on one thread that keeps the forms' messages flowing, as the
@@ -35,8 +47,20 @@ Module Ui
     Private Sub Pump()
         Dim action As Action = Nothing
         Do
-            If Work.TryTake(action, 5) Then action() Else Application.DoEvents()
+            If Not Work.TryTake(action, 5) Then
+                Application.DoEvents()
+            ElseIf action Is Nothing Then
+                Exit Do ' EndUi
+            Else
+                action()
+            End If
         Loop
+    End Sub
+
+    Sub EndUi()
+        If UiThread Is Nothing Then Exit Sub
+        Work.Add(Nothing)
+        UiThread.Join()
     End Sub
 
     ''' <summary>Lets the forms' messages flow for the given time.</summary>
@@ -66,6 +90,8 @@ Module Ui
                     body(f)
                 Finally
                     f.Close()
+                    ' A poll that the timer posted before it stopped runs here, not in the next test
+                    Wait(50)
                 End Try
             End Sub)
     End Sub
