@@ -187,7 +187,7 @@ Module Module_PSN
 	Friend Sub NewPSN_AddRecord()
 		Dim ix As Integer = PsnFile.Records.Length
 		PsnFile.VolumeHeader.NumberEventRecords = ix + 1
-		ReDim PsnFile.Records(ix)
+		ReDim Preserve PsnFile.Records(ix)
 		With PsnFile.Records(ix)
 			.FixedHeader.headerID = "PSNTYPE4".ToCharArray
 			.FixedHeader.varHdrLength = 6
@@ -251,9 +251,9 @@ Module Module_PSN
 		InitPsnStructures(PsnFile)
 		PsnFile.Name = fname
 		AddField(s, "File", PsnFile.Name)
+		Dim fs As System.IO.FileStream = Nothing
 		Try
 
-			Dim fs As System.IO.FileStream
 			Dim br As System.IO.BinaryReader
 			'---------------------------------------------------------------------------
 			fs = New IO.FileStream(DataPath & fname, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
@@ -290,6 +290,7 @@ Module Module_PSN
 			br.Close()
 			fs.Close()
 		Catch
+			If fs IsNot Nothing Then fs.Close()
 			s += "Unrecognized file"
 		End Try
 
@@ -319,7 +320,7 @@ Module Module_PSN
 		Loop
 
 		Read_Samples(br, Record)
-		Record.CRC = br.ReadUInt16()
+		If (Record.FixedHeader.flags And NO_CRC) = 0 Then Record.CRC = br.ReadUInt16()
 	End Sub
 
 	Private Sub Read_FixedHeader(br As System.IO.BinaryReader, ByRef record As PSN4_Record)
@@ -343,11 +344,11 @@ Module Module_PSN
 			Case DescID.PhasePickStruct : VarHeader.PhasePickStruct = ByteArrayToStructure(Of PSN4_PhasePick)(VarHeader.FieldBytes)
 			Case DescID.SampFilteringString : VarHeader.SampFilteringString = System.Text.Encoding.ASCII.GetString(VarHeader.FieldBytes, 0, VarHeader.length - 1)
 			Case DescID.DataloggerIdString : VarHeader.DataloggerIdString = System.Text.Encoding.ASCII.GetString(VarHeader.FieldBytes, 0, VarHeader.length - 1)
-			Case DescID.IntSensorLocString : VarHeader.IntSensorLocString = ByteArrayToStructure(Of PSN4_InternationalText)(VarHeader.FieldBytes)
-			Case DescID.IntSensorInfoString : VarHeader.IntSensorInfoString = ByteArrayToStructure(Of PSN4_InternationalText)(VarHeader.FieldBytes)
-			Case DescID.IntCommentString : VarHeader.IntCommentString = ByteArrayToStructure(Of PSN4_InternationalText)(VarHeader.FieldBytes)
+			Case DescID.IntSensorLocString : VarHeader.IntSensorLocString = ByteArrayToInternationalText(VarHeader.FieldBytes)
+			Case DescID.IntSensorInfoString : VarHeader.IntSensorInfoString = ByteArrayToInternationalText(VarHeader.FieldBytes)
+			Case DescID.IntCommentString : VarHeader.IntCommentString = ByteArrayToInternationalText(VarHeader.FieldBytes)
 			Case DescID.SensorADStruct : VarHeader.SensorADStruct = ByteArrayToStructure(Of PSN4_SensorAD)(VarHeader.FieldBytes)
-			Case DescID.PolesAndZerosStruct : VarHeader.PolesAndZerosStruct = ByteArrayToStructure(Of PSN4_PolesAndZeros)(VarHeader.FieldBytes)
+			Case DescID.PolesAndZerosStruct : VarHeader.PolesAndZerosStruct = ByteArrayToPolesAndZeros(VarHeader.FieldBytes)
 		End Select
 	End Sub
 
@@ -493,6 +494,31 @@ Module Module_PSN
 		ReturnStruct = CType(Runtime.InteropServices.Marshal.PtrToStructure(gch.AddrOfPinnedObject(), GetType(T)), T)
 		gch.Free()
 		ByteArrayToStructure = ReturnStruct
+	End Function
+	' The language ID takes the first 17 bytes, the null-terminated text the rest
+	Private Function ByteArrayToInternationalText(bytearray As Byte()) As PSN4_InternationalText
+		Dim IntText As PSN4_InternationalText
+		IntText.LanguageID = System.Text.Encoding.ASCII.GetChars(bytearray, 0, 17)
+		IntText.text = System.Text.Encoding.UTF8.GetString(bytearray, 17, bytearray.Length - 17).TrimEnd(ChrW(0))
+		ByteArrayToInternationalText = IntText
+	End Function
+	' The two counts, then the poles and the zeros, each a real and an imaginary Double
+	Private Function ByteArrayToPolesAndZeros(bytearray As Byte()) As PSN4_PolesAndZeros
+		Dim PZ As PSN4_PolesAndZeros
+		Dim br As New System.IO.BinaryReader(New System.IO.MemoryStream(bytearray))
+		PZ.NumberOfZeros = br.ReadUInt16
+		PZ.NumberOfPoles = br.ReadUInt16
+		ReDim PZ.Poles(PZ.NumberOfPoles - 1)
+		For i As Integer = 0 To PZ.NumberOfPoles - 1
+			PZ.Poles(i).Real = br.ReadDouble
+			PZ.Poles(i).Imaginary = br.ReadDouble
+		Next
+		ReDim PZ.Zeros(PZ.NumberOfZeros - 1)
+		For i As Integer = 0 To PZ.NumberOfZeros - 1
+			PZ.Zeros(i).Real = br.ReadDouble
+			PZ.Zeros(i).Imaginary = br.ReadDouble
+		Next
+		ByteArrayToPolesAndZeros = PZ
 	End Function
 	Private Function StructureToByteArray(Of T)(struct As T) As Byte()
 		Dim bytearray As Byte()
