@@ -124,6 +124,7 @@ Public Class Form1
         Dim rect As New Rectangle(0, 0, MenuStrip1.Width, MenuStrip1.Height)
         Dim b As New LinearGradientBrush(rect, Color.FromArgb(230, 230, 230), Color.FromArgb(200, 200, 200), LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(b, rect)
+        b.Dispose()
     End Sub
 
 
@@ -131,6 +132,7 @@ Public Class Form1
         Dim rect As New Rectangle(0, 0, ToolStrip1.Width, ToolStrip1.Height)
         Dim b As New LinearGradientBrush(rect, Color.White, Color.FromArgb(200, 200, 200), LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(b, rect)
+        b.Dispose()
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
@@ -394,12 +396,13 @@ Public Class Form1
             Ofd.FileName = ""
         End If
         PSN_File = PlatformAdjustedFileName(PSN_File, "")
-        Ofd.ShowDialog()
+        ' A cancelled dialog keeps the last file.
+        If Ofd.ShowDialog() = DialogResult.OK Then PSN_File = Ofd.FileName
 
-        PSN_File = Ofd.FileName
         ' PSN_Load receives only the file name, without its folder.
         PSN_Load(System.IO.Path.GetFileName(PSN_File))
         Save_INI()
+        Ofd.Dispose()
     End Sub
 
 
@@ -516,6 +519,7 @@ Public Class Form1
                 Dim rect As New Rectangle(0, 0, e.Item.Width - 1, e.Item.Height - 1)
                 Dim br As New LinearGradientBrush(rect, Color.Gold, Color.FromArgb(250, 250, 250), LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(br, rect)
+                br.Dispose()
                 e.Graphics.DrawRectangle(Pens.Orange, rect)
             Else
                 MyBase.OnRenderButtonBackground(e)
