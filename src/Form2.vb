@@ -19,9 +19,12 @@ Public Class Form2
         End If
     End Sub
     Private Sub Form2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing only hides the form, so the same instance is kept and shown again.
-        Me.Hide()
-        e.Cancel = True
+        ' A user's close only hides the form, so the same instance is kept and shown again. The
+        ' program's end or a shutdown closes it.
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            e.Cancel = True
+        End If
     End Sub
     Private Sub Form2_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         If EventsAreEnabled = False Then Exit Sub
@@ -70,7 +73,7 @@ Public Class Form2
 
         ' Row height in whole pixels, times 0.8. Example: H = 400 gives 400 \ 36 = 11, then 8.8
         ' pixels.
-        TextSize = H \ HorLines * 0.8F
+        TextSize = (H \ HorLines) * 0.8F
 
         ' Fonts below are sized in pixels, so text stays between 8 and 14 whatever the box height.
         If TextSize > 14 Then TextSize = 14
@@ -102,7 +105,7 @@ Public Class Form2
 
             ' Each row shows now plus j hours, in UTC. The format's colon follows the culture
             ' separator, so a period is turned back into a colon.
-            T = TimeOfDay.AddHours(j).ToUniversalTime.ToString("HH:mm").Replace(".", ":")
+            T = Now.AddHours(j).ToUniversalTime.ToString("HH:mm").Replace(".", ":")
             G.DrawString(T, Font, Brush, 5, yy - TextSize * 0.5 - 1)
 
         Next
@@ -147,8 +150,9 @@ Public Class Form2
 
         Font = New Font("Arial", TextSize * 1.3, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Pixel)
         ' TimeZone is fixed text inside the format pattern, so it must hold no date format
-        ' letters; it does not follow the machine's zone.
-        T = Now.ToString("yyyy/MM/dd  hh:mm:ss  " & TimeZone).Replace(".", ":")
+        ' letters; it does not follow the machine's zone. The date's slashes are quoted, so only
+        ' the culture's time separator can be a period, turned back into a colon.
+        T = Now.ToString("yyyy'/'MM'/'dd  HH:mm:ss  " & TimeZone).Replace(".", ":")
 
         SF = G.MeasureString(T, Font)
         G.DrawString(T, Font, Brush, xx1 - SF.Width, TextSize * 0.5 - 1)

@@ -31,6 +31,10 @@ Public Class StartTests
                          Form2.Close()
                          Assert.False(Form2.Visible)
                          Assert.False(Form2.IsDisposed)
+                         ' The program's end or a shutdown is not held up by it
+                         Dim exiting As New FormClosingEventArgs(CloseReason.ApplicationExitCall, False)
+                         GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form2, {exiting})
+                         Assert.False(exiting.Cancel)
                      End Sub)
     End Sub
 
