@@ -108,12 +108,9 @@ Public Class Form1
         If HalProcess.HasExited Then
             Exit Sub
         End If
-        Try
-            ' This only asks the process to close through its main window. It is neither waited
-            ' for nor killed.
-            HalProcess.CloseMainWindow()
-        Finally
-        End Try
+        ' This only asks the process to close through its main window. It is neither waited
+        ' for nor killed.
+        HalProcess.CloseMainWindow()
     End Sub
 
 
@@ -496,7 +493,7 @@ Public Class Form1
     ' =============================================================================================
     '   ToolTips, show tips even when mouse OVER controls
     ' =============================================================================================
-    Private Sub txt_Min_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_CommSpeed.MouseEnter
+    Private Sub txt_CommSpeed_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_CommSpeed.MouseEnter
         ' Turning the tooltip off and on again lets it show again each time the mouse re-enters
         ' the control.
         ttp1.Active = False
