@@ -6,10 +6,10 @@ Public Class Form_About
     Private Sub Button_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_OK.Click
         Me.Close()
     End Sub
-    Private Sub Label_www_freetw_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label_OpenSite.Click
+    Private Sub Label_OpenSite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label_OpenSite.Click
         System.Diagnostics.Process.Start("iexplore", "http://www.seismoviewer.example")
     End Sub
-    Private Sub Label_InfoFreeTW_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label_SendInfo.Click
+    Private Sub Label_SendInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label_SendInfo.Click
         Send_Mail("info@seismoviewer.example", "Info on Pribevel Geiger", "Dear Pribevel team,\n\n")
     End Sub
     Private Sub Send_Mail(ByVal sendto As String, ByVal subject As String, ByVal body As String)
