@@ -45,10 +45,10 @@ Public Class Form2
         '############################
 
         Dim ColorBackground As Color = Color.White
-        Dim ColorText As Color = Color.MidnightBlue
+        Dim ColorTitles As Color = Color.MidnightBlue
 
 
-        Dim TextColor As Color = Color.Black
+        Dim ColorLabels As Color = Color.Black
 
         Dim HorLines As Integer = 36
         Dim VerLines As Integer = 6
@@ -82,14 +82,14 @@ Public Class Form2
 
         ' Margins: left for hour labels, right for the vertical name, top and bottom for title and
         ' minute labels.
-        Dim xx5 As Single = TextSize * 4
-        Dim xx1 As Single = W - TextSize * 2
+        Dim PlotLeft As Single = TextSize * 4
+        Dim PlotRight As Single = W - TextSize * 2
 
-        Dim yy5 As Single = TextSize * 2.5
-        Dim yy1 As Single = H - TextSize * 2.5
+        Dim PlotTop As Single = TextSize * 2.5
+        Dim PlotBottom As Single = H - TextSize * 2.5
 
 
-        Dim Brush As SolidBrush = New SolidBrush(TextColor)
+        Dim Brush As SolidBrush = New SolidBrush(ColorLabels)
         G.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         Dim Font As Font = New Font("Arial", TextSize, FontStyle.Regular, GraphicsUnit.Pixel, 0, False)
 
@@ -100,8 +100,8 @@ Public Class Form2
         'Disegno le linee orizzontali
         For j = 0 To HorLines - 1
             ' Rows are spaced by 1/(HorLines + 1) of the plot height, so none lies on the frame.
-            yy = yy5 + (j + 1) / (HorLines + 1) * (yy1 - yy5)
-            G.DrawLine(Pens.LightGray, xx5 - TextSize * 0.5F, yy, xx1, yy)
+            yy = PlotTop + (j + 1) / (HorLines + 1) * (PlotBottom - PlotTop)
+            G.DrawLine(Pens.LightGray, PlotLeft - TextSize * 0.5F, yy, PlotRight, yy)
 
             ' Each row shows now plus j hours, in UTC. The format's colon follows the culture
             ' separator, so a period is turned back into a colon.
@@ -124,25 +124,24 @@ Public Class Form2
 
             ' Lines mark the left edge of each ten-minute column; the last right edge is the
             ' rectangle drawn after the loop.
-            xx = xx5 + i / VerLines * (xx1 - xx5)
-            G.DrawLine(CentralLinePen, xx, yy5, xx, yy1)
+            xx = PlotLeft + i / VerLines * (PlotRight - PlotLeft)
+            G.DrawLine(CentralLinePen, xx, PlotTop, xx, PlotBottom)
 
             T = ((i + 1) * 10).ToString
             ' Labels 10 to 60 sit at each column's right end, e.g. 10 at one sixth of the width.
-            xx = xx5 + (i + 1) / VerLines * (xx1 - xx5)
-            G.DrawString(T, Font, Brush, xx - TextSize * 0.8, yy1 + TextSize * 0.2)
+            xx = PlotLeft + (i + 1) / VerLines * (PlotRight - PlotLeft)
+            G.DrawString(T, Font, Brush, xx - TextSize * 0.8, PlotBottom + TextSize * 0.2)
         Next
 
         'Disegno il rettangolo centrale
-        G.DrawRectangle(Pens.Gray, xx5, yy5, xx1 - xx5, yy1 - yy5)
+        G.DrawRectangle(Pens.Gray, PlotLeft, PlotTop, PlotRight - PlotLeft, PlotBottom - PlotTop)
 
 
-        Brush = New SolidBrush(ColorText)
+        Brush = New SolidBrush(ColorTitles)
         G.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
         Font = New Font("Arial", TextSize * 1.5, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Pixel)
-        G.DrawString(HelicordMsg, Font, Brush, xx5, TextSize * 0.3)
+        G.DrawString(HelicordMsg, Font, Brush, PlotLeft, TextSize * 0.3)
 
-        Font = New Font("Arial", TextSize * 1.5, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Pixel)
         Dim SF As SizeF = G.MeasureString(City, Font)
 
         G.DrawString(City, Font, Brush, W \ 2 - SF.Width / 2, TextSize * 0.3)
@@ -155,24 +154,23 @@ Public Class Form2
         T = Now.ToString("yyyy'/'MM'/'dd  HH:mm:ss  " & TimeZone).Replace(".", ":")
 
         SF = G.MeasureString(T, Font)
-        G.DrawString(T, Font, Brush, xx1 - SF.Width, TextSize * 0.5 - 1)
+        G.DrawString(T, Font, Brush, PlotRight - SF.Width, TextSize * 0.5 - 1)
 
 
         Font = New Font("Arial", TextSize * 1.2, FontStyle.Bold, GraphicsUnit.Pixel)
         T = UTC & Now.ToUniversalTime.ToString("yyyy/MM/dd")
-        G.DrawString(T, Font, Brush, TextSize * 0.3, yy1 + TextSize * 0.5 - 1)
+        G.DrawString(T, Font, Brush, TextSize * 0.3, PlotBottom + TextSize * 0.5 - 1)
 
 
         Brush = New SolidBrush(Color.Gray)
-        Dim sf2 As StringFormat = New StringFormat
-        sf2.FormatFlags = Drawing.StringFormatFlags.DirectionVertical
+        Dim VerticalFormat As StringFormat = New StringFormat
+        VerticalFormat.FormatFlags = Drawing.StringFormatFlags.DirectionVertical
         Font = New Font("Arial", TextSize * 1.1, FontStyle.Bold, GraphicsUnit.Pixel)
-        G.DrawString(AppName, Font, Brush, xx1 + TextSize * 0.1, yy5, sf2)
+        G.DrawString(AppName, Font, Brush, PlotRight + TextSize * 0.1, PlotTop, VerticalFormat)
 
 
-        Brush = New SolidBrush(Color.Gray)
         Font = New Font("Arial", TextSize * 1, FontStyle.Bold, GraphicsUnit.Pixel)
-        G.DrawString("minutes", Font, Brush, xx1 - TextSize * 6, yy1 + TextSize * 0.6 - 1)
+        G.DrawString("minutes", Font, Brush, PlotRight - TextSize * 6, PlotBottom + TextSize * 0.6 - 1)
 
     End Sub
 
