@@ -531,12 +531,11 @@ Module Module_PSN
 	End Function
 
 	Private Function CalcCrcFromRecord(record As PSN4_Record) As UInt16
-		Dim returnCrc As UInt16
 		CRC16_Init(0)
 		CRC16_Add_ByteArray(record.FixedHeaderBytes)
 		For Each VarHeader As PSN4_VarHeader In record.VarHeaders
 			CRC16_Add_Byte(VarHeader.checkNumber)
-			CRC16_Add_Byte(CType(VarHeader.id, Byte))
+			CRC16_Add_Byte(VarHeader.id)
 			CRC16_Add_Int32(VarHeader.length)
 			If VarHeader.id > DescID.EndRecordMark Then
 				CRC16_Add_ByteArray(VarHeader.FieldBytes)
@@ -552,8 +551,7 @@ Module Module_PSN
 			Case 3	' 64-bit float (double)
 				CRC16_Add_Double_Array(record.DataDouble)
 		End Select
-		returnCrc = CRC16_GetCrc()
-		CalcCrcFromRecord = returnCrc
+		CalcCrcFromRecord = CRC16_GetCrc()
 	End Function
 
 
