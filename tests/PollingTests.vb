@@ -1,6 +1,6 @@
 Public Class PollingTests
 
-    Private Shared Function Timer(ByVal f As Form1) As MilliTimer
+    Private Shared Function PollingTimer(ByVal f As Form1) As MilliTimer
         Return CType(GetType(Form1).GetProperty("mtimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), MilliTimer)
     End Function
 
@@ -46,9 +46,9 @@ Public Class PollingTests
     <Fact>
     Public Sub PollingTimeChange_ReachesTheRunningTimer()
         WithMainForm(Sub(f)
-                         Assert.Equal(5, Timer(f).Interval)
+                         Assert.Equal(5, PollingTimer(f).Interval)
                          f.txt_PollingTime.Text = "40"
-                         Assert.Equal(40, Timer(f).Interval)
+                         Assert.Equal(40, PollingTimer(f).Interval)
                      End Sub)
     End Sub
 
